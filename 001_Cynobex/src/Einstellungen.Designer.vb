@@ -1,0 +1,4 @@
+Partial Class Einstellung
+    Inherits System.Windows.Forms.Form
+
+End Class
