@@ -547,7 +547,7 @@ Partial Public Class Einstellung
                 WriteString("AuthenticateUserAdmin", Kasse.se1.ReturnCode.ToString())
             Else
                 WriteString("AdminAuthenticationResult", adminAuthenticationResult.authenticationResult.ToString())
-                If adminAuthenticationResult.authenticationResult <> TSE.SeAuthenticationResults.Ok Then
+                If adminAuthenticationResult.authenticationResult <> TSE.SeAuthenticationResult.authenticationOk Then
                     ' On a refused login only the remaining tries are written. No initialization,
                     ' mapping or logout follows.
                     WriteInteger("AdminRemainingRetries", adminAuthenticationResult.remainingRetries)
@@ -628,7 +628,7 @@ Partial Public Class Einstellung
             WriteString("AuthenticateUserAdmin", Kasse.se1.ReturnCode.ToString())
         Else
             WriteString("AdminAuthenticationResult", adminAuthenticationResult.authenticationResult.ToString())
-            If adminAuthenticationResult.authenticationResult <> TSE.SeAuthenticationResults.Ok Then
+            If adminAuthenticationResult.authenticationResult <> TSE.SeAuthenticationResult.authenticationOk Then
                 WriteInteger("AdminRemainingRetries", adminAuthenticationResult.remainingRetries)
             Else
 

@@ -970,7 +970,7 @@ Partial Public Class Kasse
 
         'Rendering
 
-        Dim renderer As New PdfDocumentRenderer(True, PdfSharp.Pdf.PdfFontEmbedding.Always)
+        Dim renderer As New PdfDocumentRenderer(True)
         renderer.Document = doc
         renderer.RenderDocument()
 

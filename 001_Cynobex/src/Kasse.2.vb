@@ -19,7 +19,7 @@ Partial Public Class Kasse
     Dim ACAnzahl(100), KAnzahl As Double
     Dim KellnerKz As Integer
     Private BonArtikel(100), BonPreis(100) As String
-    Dim BonNr% = 1, PosZeile% = 0
+    Friend BonNr% = 1
     Dim Testbetrieb As Integer = 0
     Dim Testbit As Integer = 0
     Dim Testz As New Testzeit
@@ -37,7 +37,7 @@ Partial Public Class Kasse
     Private ReadOnly DataConString$ = "Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" &
                         CStr(My.Computer.FileSystem.SpecialDirectories.MyDocuments) &
                         "\Cynobex2\daten26.mdb; Jet OLEDB:Database Password=DB_PASSWORD;"
-    Private con As New OleDbConnection(DataConString)
+    Friend con As New OleDbConnection(DataConString)
 
     Dim daBonKopf As New OleDbDataAdapter("Select * from BonKopf", con)
     Dim daBon As New OleDbDataAdapter("Select * from Bon", con)
@@ -68,16 +68,16 @@ Partial Public Class Kasse
     Dim dsBonKopf As New DataSet
     Dim dsBon As New DataSet
     Dim dsBelegDruck As New DataSet
-    Dim dsTasten As New DataSet
-    Dim dsSchluessel As New DataSet
-    Dim dsArtikel As New DataSet
-    Dim dsPreis As New DataSet
-    Dim dsPfand As New DataSet
+    Friend dsTasten As New DataSet
+    Friend dsSchluessel As New DataSet
+    Friend dsArtikel As New DataSet
+    Friend dsPreis As New DataSet
+    Friend dsPfand As New DataSet
     Dim dsBestand As New DataSet
     Dim dsRegi As New DataSet
-    Dim dsGesamt As New DataSet
+    Friend dsGesamt As New DataSet
     Dim dsHauptkasse As New DataSet
-    Dim dsUSt As New DataSet
+    Friend dsUSt As New DataSet
     Dim dsBed1 As New DataSet
     Dim dsBed2 As New DataSet
     Dim dsBed3 As New DataSet

@@ -9,7 +9,6 @@ Imports System.IO.Ports
 Imports System.Runtime.CompilerServices
 Imports Microsoft.VisualBasic.ApplicationServices
 Imports MigraDoc.Rendering
-Imports MigraDoc.DocumentObjectModel
 Imports PdfSharp
 Imports System.Globalization.NumberFormatInfo
 

@@ -1,7 +1,5 @@
 Option Explicit On
-Imports System.Threading
 Imports MigraDoc.Rendering
-Imports MigraDoc.DocumentObjectModel
 Imports MigraDoc.DocumentObjectModel.Styles
 Imports PdfSharp.Drawing
 Imports PdfSharp.Fonts
