@@ -13,6 +13,7 @@ Partial Public Class Kasse
     ''' total except their own section.
     ''' </summary>
     Private Sub Z_PDF_Gesamtfinanzbericht(BTabelle As String)
+        If PdfSharp.Fonts.GlobalFontSettings.FontResolver Is Nothing Then PdfSharp.Fonts.GlobalFontSettings.FontResolver = New PdfSchriften()
         'Abfrage für die Datenzeilen
         Dim sql As String = "Select Artikel, sum(Anzahl) as Anzahl, EPreis, sum(Preis) as Preis, sum(MwSt) as MwSt From " + BTabelle + " where (Test_Bit = 0) and (Tastennr > 0) Group By Artikel, EPreis"
         Dim sql2 As String = "Select Artikel, sum(Anzahl) as Anzahl, EPreis, sum(Preis) as Preis, sum(MwSt) as MwSt From " + BTabelle + " where (Test_Bit = 0) and (Tastennr = 0) Group By Artikel, EPreis"
@@ -976,6 +977,7 @@ Partial Public Class Kasse
 
         'my computer
         Dim Filename As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments + "\Cynobex2\" + "Finanzberichte\" + "Z-Abschluß_Nr_" & My.Settings.Z_NR & "_" & DateString & "_" & Hour(Now) & "-" & Minute(Now) & "-" & Second(Now) & ".pdf"
+        System.IO.Directory.CreateDirectory(System.IO.Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, "Cynobex2", "Finanzberichte"))
         ' Save the document...
         renderer.PdfDocument.Save(Filename)
         '...and start a viewer.

@@ -45,6 +45,9 @@ Partial Public Class Kasse
         Dim cbBon As New OleDbCommandBuilder(daBon)
         Try
             con.Open()
+            ' Refilled first, so that the rows carry the Autowert keys the database gave them.
+            dsBon.Clear()
+            daBon.Fill(dsBon, "Bon")
             For Each drBon In TableBon.Rows
                 drBon("Zahlart_Typ") = Zahlart
             Next
