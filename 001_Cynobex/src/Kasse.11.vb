@@ -977,10 +977,13 @@ Partial Public Class Kasse
 
         'my computer
         Dim Filename As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments + "\Cynobex2\" + "Finanzberichte\" + "Z-Abschluß_Nr_" & My.Settings.Z_NR & "_" & DateString & "_" & Hour(Now) & "-" & Minute(Now) & "-" & Second(Now) & ".pdf"
-        System.IO.Directory.CreateDirectory(System.IO.Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, "Cynobex2", "Finanzberichte"))
         ' Save the document...
         renderer.PdfDocument.Save(Filename)
-        '...and start a viewer.
-        Process.Start(Filename)
+        '...and start a viewer. Mono cannot hand a document to a viewer and throws; the report is saved all the same.
+        Try
+            Process.Start(Filename)
+        Catch ex As System.ComponentModel.Win32Exception
+            Protokoll_Txt("PDF-Anzeige: " & ex.Message)
+        End Try
     End Sub
 End Class
