@@ -16,7 +16,7 @@ Public Class TastenDesign
         Exit Sub
     End Sub
     Private Sub TastenDesign_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.ActiveForm.SetDesktopLocation(Kasse.Location.X + 160, Kasse.Location.Y + 120)
+        Me.SetDesktopLocation(Kasse.Location.X + 160, Kasse.Location.Y + 120)
         CBArtikel.DataSource = Kasse.dsArtikel.Tables("Artikel")
         CBArtikel.DisplayMember = "Artikel"
         CBArtikel.ValueMember = "Artikel"

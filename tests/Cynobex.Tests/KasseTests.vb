@@ -1,0 +1,85 @@
+Imports System.IO
+
+Public Class KasseTests
+    ''' <summary>Two keys with articles, as the key editor stores them.</summary>
+    Const ZweiTasten = "UPDATE Tastenbelegung SET Artikel = 'Cola', Preis = '2,50', Pfand = '0,00' WHERE Taste = 1; " &
+                       "UPDATE Tastenbelegung SET Artikel = 'Brezel', Preis = '1,20', Pfand = '0,00', MwSt = '7,00', UStID = 2 WHERE Taste = 2;"
+
+    <Fact>
+    Sub Start_auf_neuer_Datenbank()
+        AufUi(Sub()
+                  Dim k = NeueKasse(sql:=ZweiTasten & "INSERT INTO Bon (Anzahl, Artikel, Preis) VALUES (1, 'Rest', 1);")
+                  Assert.Contains("FREEWARE", k.Text)
+                  Assert.True(Application.OpenForms.OfType(Of Registrierung)().Single().Visible)
+                  Assert.Equal(76, k.dsTasten.Tables(0).Rows.Count)
+                  Assert.True(k.Button1.Enabled)
+                  Assert.StartsWith("Cola", k.Button1.Text)
+                  Assert.False(k.Button3.Enabled)
+                  Assert.False(k.Button138.Enabled)
+                  Assert.Equal(0, Abfrage("SELECT * FROM Bon").Rows.Count)
+              End Sub)
+    End Sub
+
+    <Fact>
+    Sub Taste_aus_dem_Tasteneditor_bleibt_nach_Neustart()
+        AufUi(Sub()
+                  Dim k = NeueKasse()
+                  k.Passworteingabe = True
+                  k.Label2.Text = "Passwort: "
+                  For Each t In {k.Eingabe1, k.Eingabe9, k.Eingabe0, k.Eingabe5, k.EnterButton}
+                      t.PerformClick()
+                  Next
+                  Assert.Equal(1, k.Progmodus)
+                  k.Button3.PerformClick()
+                  Dim editor = Cynobex.My.MyProject.Forms.TastenDesign
+                  editor.CBArtikel.Text = "Apfelschorle"
+                  editor.CBPreis.Text = "3,1"
+                  editor.Uebernehmen.PerformClick()
+                  k = NeueKasse(behalteDaten:=True)
+                  Assert.True(k.Button3.Enabled)
+                  Assert.Equal("Apfelschorle" & vbCrLf & "3,10", k.Button3.Text)
+              End Sub)
+    End Sub
+
+    <Fact>
+    Sub Barverkauf_bucht_und_laesst_die_Summe_fuer_das_Rueckgeld()
+        AufUi(Sub()
+                  Dim k = NeueKasse(sql:=ZweiTasten)
+                  Dim bonId = k.BonID, bonNr = k.BonNr
+                  k.Button1.PerformClick()
+                  k.Button2.PerformClick()
+                  k.Istgleich.PerformClick()
+                  Dim gesamt = Abfrage("SELECT Artikel, Preis, Zahlart_Typ, Bednr, Bon_ID FROM Gesamt ORDER BY Autowert")
+                  Assert.Equal({"Cola", "Brezel"}, gesamt.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Artikel"))))
+                  Assert.All(gesamt.Rows.Cast(Of DataRow), Sub(r) Assert.Equal("Bar", r("Zahlart_Typ")))
+                  Assert.Equal(100L, CLng(gesamt.Rows(0)("Bednr")))
+                  Assert.Equal(2, Abfrage("SELECT * FROM Bedienung100").Rows.Count)
+                  Assert.Equal(2, k.dsGesamt.Tables("Gesamt").Rows.Count)
+                  Assert.Equal(bonId + 1, k.BonID)
+                  Assert.Equal(bonNr + 1, k.BonNr)
+                  Assert.Equal(0, k.PosZeile)
+                  Assert.Equal(0, Abfrage("SELECT * FROM Bon").Rows.Count)
+                  Assert.Equal(3.7, k.GDSumme, 3)
+                  Assert.False(k.Istgleich.Enabled)
+                  Assert.True(k.GegebenButton.Enabled)
+                  Assert.True(k.btBeleg.Visible)
+              End Sub)
+    End Sub
+
+    <Fact>
+    Sub Anfangsbestand_wird_als_Wechselgeld_gefunden()
+        AufUi(Sub()
+                  Dim k = NeueKasse()
+                  k.INSERT_Bon_Datarow(1, "Anfangsbestand", 100, 100, 0, 0, 0, 1, "0", 0, "", 0, k.BonNr, 1, "Beleg", "Wechselgeld", "Anfangsbestand", "Bar", "1", 1)
+                  k.Istgleichfunktion("Bar")
+                  Assert.Equal(100.0F, k.Wechselgeld())
+              End Sub)
+    End Sub
+
+    <Fact>
+    Sub Verschluesseln_und_Entschluesseln_geben_den_Text_zurueck()
+        Dim geheim = Testzeit.Verschlüsseln("4711", "21")
+        Assert.NotEqual("4711", geheim)
+        Assert.Equal("4711", Testzeit.Entschlüsseln(geheim, "21"))
+    End Sub
+End Class
