@@ -1,0 +1,121 @@
+''' <summary>The keys of the main window whose handlers switch the till's modes.</summary>
+Public Class TastenTests
+    Const Cola = "UPDATE Tastenbelegung SET Artikel = 'Cola', Preis = '2,50', Pfand = '0,00' WHERE Taste = 1;"
+
+    Private Shared Function BonZeilen() As DataRow()
+        Return Abfrage("SELECT * FROM Bon ORDER BY Autowert").Rows.Cast(Of DataRow).ToArray()
+    End Function
+
+    <Fact>
+    Sub Gegeben_und_50_zeigen_das_Rueckgeld()
+        AufUi(Sub()
+                  Dim k = NeueKasse(sql:=Cola)
+                  k.Button1.PerformClick()
+                  k.Istgleich.PerformClick()
+                  k.GegebenButton.PerformClick()
+                  Assert.Equal(",", k.EingabeP.Text)
+                  Assert.True(k.Eingabe50.Right <= k.GroupBox1.Width)
+                  k.Eingabe50.PerformClick()
+                  Assert.Equal("ZURÜCK", k.Label2.Text)
+                  Assert.Equal("47,50", k.Label3.Text)
+                  Assert.Equal(320, k.GroupBox1.Width)
+              End Sub)
+    End Sub
+
+    <Fact>
+    Sub Gutschein_bucht_eine_negative_Zeile()
+        AufUi(Sub()
+                  Dim k = NeueKasse(sql:=Cola)
+                  k.Button1.PerformClick()
+                  k.BtGutschein.PerformClick()
+                  k.Button1.PerformClick()
+                  Dim zeile = BonZeilen().Last()
+                  Assert.Equal(-2.5, CDbl(zeile("Preis")), 3)
+                  Assert.Equal("EinzweckgutscheinEinloesung", zeile("GV_Typ"))
+              End Sub)
+    End Sub
+
+    <Fact>
+    Sub Stornomodus_nach_Passwort_12_bucht_negativ()
+        AufUi(Sub()
+                  Dim k = NeueKasse(sql:=Cola)
+                  k.BtStorno.PerformClick()
+                  For Each t In {k.Eingabe1, k.Eingabe2, k.EnterButton}
+                      t.PerformClick()
+                  Next
+                  k.Button1.PerformClick()
+                  Assert.Equal(-2.5, CDbl(BonZeilen().Single()("Preis")), 3)
+                  k.BtStorno.PerformClick()
+                  k.Button1.PerformClick()
+                  Assert.Equal(2.5, CDbl(BonZeilen().Last()("Preis")), 3)
+              End Sub)
+    End Sub
+
+    <Fact>
+    Sub Tischnummer_erreicht_die_Bonzeilen()
+        AufUi(Sub()
+                  Dim k = NeueKasse(sql:=Cola)
+                  For Each t In {k.EingabeTnr, k.Eingabe7, k.EnterButton, k.Button1}
+                      t.PerformClick()
+                  Next
+                  Assert.Equal(7L, CLng(BonZeilen().Single()("Tischnr")))
+              End Sub)
+    End Sub
+
+    <Fact>
+    Sub Testbetrieb_bucht_Test_Bit_1_ohne_Betrag()
+        AufUi(Sub()
+                  Dim k = NeueKasse(sql:=Cola)
+                  k.GroupBox2.Visible = True
+                  k.btTestbetrieb.PerformClick()
+                  k.Button1.PerformClick()
+                  Dim zeile = BonZeilen().Single()
+                  Assert.Equal(1L, CLng(zeile("Test_Bit")))
+                  Assert.Equal(0.0, CDbl(zeile("Preis")))
+                  Assert.Equal("AVTraining", zeile("Bon_Typ"))
+                  ' Not switched back while a receipt is open.
+                  k.btTestbetrieb.PerformClick()
+                  k.Button1.PerformClick()
+                  Assert.Equal(1L, CLng(BonZeilen().Last()("Test_Bit")))
+              End Sub)
+    End Sub
+
+    <Fact>
+    Sub Protokoll_mit_P_zeigen_und_mit_Klick_schliessen()
+        AufUi(Sub()
+                  Dim k = NeueKasse()
+                  k.EingabeP.PerformClick()
+                  Assert.True(k.TextBox1.Visible)
+                  k.TextBox1.GetType().GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(k.TextBox1, {EventArgs.Empty})
+                  Assert.False(k.TextBox1.Visible)
+                  Assert.True(k.GroupBox1.Visible)
+              End Sub)
+    End Sub
+
+    <Fact>
+    Sub Tisch_bezahlt_loescht_nur_seine_Zeilen()
+        AufUi(Sub()
+                  Dim k = NeueKasse(sql:="INSERT INTO Tisch (Tischnr, Anzahl, Artikel, Preis) VALUES (3, 1, 'Bier', 4.5), (7, 2, 'Wein', 9);")
+                  ' The tables page is removed at start; the test puts it back.
+                  k.TabControl1.TabPages.Add(k.TabPage3)
+                  k.TabControl1.SelectedTab = k.TabPage3
+                  Warten(200)
+                  k.DataGridView2.CurrentCell = k.DataGridView2.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = "7").Cells(0)
+                  k.TNrBezahlt.PerformClick()
+                  Assert.Equal({3L}, Abfrage("SELECT Tischnr FROM Tisch").Rows.Cast(Of DataRow).Select(Function(r) CLng(r(0))))
+              End Sub)
+    End Sub
+
+    <Fact>
+    Sub Schliessen_nur_ohne_offenen_Bon()
+        AufUi(Sub()
+                  Dim k = NeueKasse(sql:=Cola)
+                  k.Button1.PerformClick()
+                  k.Button44.PerformClick()
+                  Assert.False(k.IsDisposed)
+                  k.Istgleich.PerformClick()
+                  k.Button44.PerformClick()
+                  Assert.True(k.IsDisposed)
+              End Sub)
+    End Sub
+End Class
