@@ -1577,7 +1577,6 @@ Partial Class Einstellung
         ' 
         ' DataGridView3
         ' 
-        DataGridView3.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
         DataGridView3.BorderStyle = BorderStyle.None
         DataGridView3.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.AutoSize
         DataGridView3.Location = New Point(17, 13)

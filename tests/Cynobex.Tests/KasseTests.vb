@@ -70,8 +70,15 @@ Public Class KasseTests
     Sub Anfangsbestand_wird_als_Wechselgeld_gefunden()
         AufUi(Sub()
                   Dim k = NeueKasse()
-                  k.INSERT_Bon_Datarow(1, "Anfangsbestand", 100, 100, 0, 0, 0, 1, "0", 0, "", 0, k.BonNr, 1, "Beleg", "Wechselgeld", "Anfangsbestand", "Bar", "1", 1)
-                  k.Istgleichfunktion("Bar")
+                  Dim einstellung = Cynobex.My.MyProject.Forms.Einstellung
+                  einstellung.Show()
+                  Dim seite As Control = einstellung.BtAnfBestBuchen
+                  Do Until TypeOf seite Is TabPage
+                      seite = seite.Parent
+                  Loop
+                  CType(seite.Parent, TabControl).SelectedTab = CType(seite, TabPage)
+                  einstellung.TxtAnfangsBest.Text = "100"
+                  einstellung.BtAnfBestBuchen.PerformClick()
                   Assert.Equal(100.0F, k.Wechselgeld())
               End Sub)
     End Sub
