@@ -10,8 +10,10 @@ dotnet build tests/Cynobex.Tests
 bash stubs/printers.sh
 bash stubs/serial.sh
 export HOME="$(mktemp -d)" LD_PRELOAD=/tmp/cynobex-seriell/ttyshim.so
+# The tests run in a network namespace of their own with only the loopback: nothing but
+# 127.0.0.1 can be reached (the spooler is reached through its socket file).
 status=0
 for t in ZvtPay.Tests Cynobex.Tests; do
-  xvfb-run -a -s "-screen 0 1280x1024x24" timeout 1500 dotnet test "tests/$t" --no-build || status=1
+  unshare -n bash -c 'ip link set lo up && exec xvfb-run -a -s "-screen 0 1280x1024x24" timeout 1500 dotnet test "tests/$0" --no-build' "$t" || status=1
 done
 exit $status

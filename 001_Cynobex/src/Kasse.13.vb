@@ -190,7 +190,7 @@ Partial Public Class Kasse
     ''' Only exit code 0 means paid.
     ''' </summary>
     Friend Function ZVT(ByVal betrag As String) As Boolean
-        Dim Zahlung As Process = Process.Start(System.IO.Path.Combine(Application.StartupPath, "ZvtPay.exe"), betrag)
+        Dim Zahlung As Process = Process.Start(System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ZvtPay.exe"), betrag)
         Zahlung.WaitForExit()
         Protokoll_Txt("ZVT " & betrag & " Ergebnis: " & Zahlung.ExitCode)
         Return Zahlung.ExitCode = 0
