@@ -37,8 +37,8 @@ Partial Public Class Kasse
 
         If Zahlart = "Unbar" And G_Summe > 0 Then
             Dim betrag As String = G_Summe.ToString("0.00", Globalization.CultureInfo.GetCultureInfo("de-DE"))
-            If My.Settings.ZVT And Not ZVT(betrag) Then Exit Sub
-            If My.Settings.SumUpSolo And Not SumUp(betrag) Then Exit Sub
+            If My.Settings.ZVT AndAlso Not ZVT(betrag) Then Exit Sub
+            If My.Settings.SumUpSolo AndAlso Not SumUp(betrag) Then Exit Sub
         End If
         strZahlart = Zahlart
 
