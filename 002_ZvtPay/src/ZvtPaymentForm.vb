@@ -267,7 +267,7 @@ Friend Class ZvtPaymentForm
 
         Using zvtConnection As New TcpNetworkDeviceCommunication(laden.IP, laden.Port, False, Nothing)
             Try
-                Await zvtConnection.ConnectAsync().ConfigureAwait(False)
+                Await zvtConnection.ConnectAsync()
                 ' ConnectAsync can complete without a connection, so IsConnected is checked.
                 If Not zvtConnection.IsConnected Then
                     _exitCode = 4
@@ -293,7 +293,7 @@ Friend Class ZvtPaymentForm
                     lblStatus.Text = "Registrierung am Terminal ..."
                     ' The payment or reversal is sent only after registration succeeds. A failed
                     ' registration maps to the same exit codes.
-                    Dim registrationResponse = Await zvt.RegistrationAsync(CreateRegistrationConfig(laden.BonAmTerminal)).ConfigureAwait(False)
+                    Dim registrationResponse = Await zvt.RegistrationAsync(CreateRegistrationConfig(laden.BonAmTerminal))
 
                     If registrationResponse.State <> CommandResponseState.Successful Then
                         _exitCode = MapCommandResponseToExitCode(registrationResponse)
@@ -303,7 +303,7 @@ Friend Class ZvtPaymentForm
                     End If
 
                     lblStatus.Text = operationStatusText
-                    Dim response = Await operation(zvt).ConfigureAwait(False)
+                    Dim response = Await operation(zvt)
                     _exitCode = MapCommandResponseToExitCode(response)
 
                     ApplyResultToUi(response, isPayment)
@@ -321,8 +321,8 @@ Friend Class ZvtPaymentForm
                         ' LogOff runs only after success. The 2 s delay keeps the result visible
                         ' before the form closes itself; on failure the form stays open for
                         ' Erneut.
-                        Await zvt.LogOffAsync().ConfigureAwait(False)
-                        Await Task.Delay(2000).ConfigureAwait(False)
+                        Await zvt.LogOffAsync()
+                        Await Task.Delay(2000)
                         BeginInvokeIfNeeded(AddressOf Me.Close)
                     End If
                 End Using
