@@ -2,19 +2,13 @@ Imports System.IO
 
 ''' <summary>The day closing (Z report) of the whole till and of the main till.</summary>
 Public Class AbschlussTests
-    Const ZweiTasten = "UPDATE Tastenbelegung SET Artikel = 'Cola', Preis = '2,50', Pfand = '0,00' WHERE Taste = 1; " &
-                       "UPDATE Tastenbelegung SET Artikel = 'Brezel', Preis = '1,20', Pfand = '0,00', MwSt = '7,00', UStID = 2 WHERE Taste = 2;"
     Shared ReadOnly Berichte As String = Path.Combine(Daten, "Finanzberichte")
 
     ''' <summary>Password 1905 opens programming mode, where the Z keys are.</summary>
     Private Shared Sub Programmiermodus(k As Kasse)
         Dim s = Cynobex.My.MySettings.Default
         s.Drucker1 = True : s.DruckerName1 = "Bondrucker1"
-        k.Passworteingabe = True
-        k.Label2.Text = "Passwort: "
-        For Each t In {k.Eingabe1, k.Eingabe9, k.Eingabe0, k.Eingabe5, k.EnterButton}
-            t.PerformClick()
-        Next
+        Passwort(k, "1905")
     End Sub
 
     Private Shared Function PdfText(datei As String) As String

@@ -2,8 +2,6 @@ Imports System.IO
 
 ''' <summary>What reaches the device stand-ins (stubs/printers.sh, stubs/serial.sh) from a sale.</summary>
 Public Class GeraeteTests
-    Const ZweiTasten = "UPDATE Tastenbelegung SET Artikel = 'Cola', Preis = '2,50', Pfand = '0,00' WHERE Taste = 1; " &
-                       "UPDATE Tastenbelegung SET Artikel = 'Brezel', Preis = '1,20', Pfand = '0,00', MwSt = '7,00', UStID = 2 WHERE Taste = 2;"
     Friend Const Drucker = "/tmp/cynobex-drucker/drucker"
     Const Seriell = "/tmp/cynobex-seriell/"
     Const Schnitt = ChrW(29) & "V" & ChrW(1)
@@ -82,4 +80,22 @@ Public Class GeraeteTests
                   Assert.EndsWith(ChrW(29) & "V1" & vbLf, bon)
               End Sub)
     End Sub
+    <Fact>
+    Sub Beleg_druckt_den_letzten_Verkauf()
+        AufUi(Sub()
+                  Dim k = NeueKasse(sql:=ZweiTasten)
+                  Dim s = Cynobex.My.MySettings.Default
+                  s.Drucker1 = True : s.DruckerName1 = "Bondrucker1"
+                  k.Button1.PerformClick()
+                  k.Istgleich.PerformClick()
+                  Dim ab = Laenge(Drucker & "1.bin")
+                  k.btBeleg.PerformClick()
+                  Dim beleg = Empfangen(Drucker & "1.bin", ab, Schnitt)
+                  Assert.Contains("Beleg", beleg)
+                  Assert.Contains("1 x Cola", beleg)
+                  Assert.Contains("Bar", beleg)
+                  Assert.False(k.btBeleg.Visible)
+              End Sub)
+    End Sub
+
 End Class

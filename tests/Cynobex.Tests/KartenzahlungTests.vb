@@ -64,7 +64,7 @@ Public Class KartenzahlungTests
                                    End Sub)
         bediener.Start()
         AufUi(Sub()
-                  Dim k = NeueKasse(sql:="UPDATE Tastenbelegung SET Artikel = 'Cola', Preis = '2,50', Pfand = '0,00' WHERE Taste = 1;")
+                  Dim k = NeueKasse(sql:=Cola)
                   Cynobex.My.MySettings.Default.ZVT = True
                   k.Button1.PerformClick()
                   k.btUnbar.PerformClick()

@@ -1,9 +1,6 @@
 Imports System.IO
 
 Public Class KasseTests
-    ''' <summary>Two keys with articles, as the key editor stores them.</summary>
-    Const ZweiTasten = "UPDATE Tastenbelegung SET Artikel = 'Cola', Preis = '2,50', Pfand = '0,00' WHERE Taste = 1; " &
-                       "UPDATE Tastenbelegung SET Artikel = 'Brezel', Preis = '1,20', Pfand = '0,00', MwSt = '7,00', UStID = 2 WHERE Taste = 2;"
 
     <Fact>
     Sub Start_auf_neuer_Datenbank()
@@ -24,11 +21,7 @@ Public Class KasseTests
     Sub Taste_aus_dem_Tasteneditor_bleibt_nach_Neustart()
         AufUi(Sub()
                   Dim k = NeueKasse()
-                  k.Passworteingabe = True
-                  k.Label2.Text = "Passwort: "
-                  For Each t In {k.Eingabe1, k.Eingabe9, k.Eingabe0, k.Eingabe5, k.EnterButton}
-                      t.PerformClick()
-                  Next
+                  Passwort(k, "1905")
                   Assert.Equal(1, k.Progmodus)
                   k.Button3.PerformClick()
                   Dim editor = Cynobex.My.MyProject.Forms.TastenDesign
@@ -89,4 +82,30 @@ Public Class KasseTests
         Assert.NotEqual("4711", geheim)
         Assert.Equal("4711", Testzeit.Entschlüsseln(geheim, "21"))
     End Sub
+    <Fact>
+    Sub Servicepasswort_2105_zeigt_SQL_Abfragen()
+        AufUi(Sub()
+                  Dim k = NeueKasse()
+                  Passwort(k, "2105")
+                  Dim anzeige = Application.OpenForms.OfType(Of SQLAnzeige)().Single()
+                  anzeige.TextBox1.Text = "SELECT * FROM USt"
+                  anzeige.BtAusfuehren.PerformClick()
+                  Assert.Equal(3, anzeige.DataGridView1.RowCount)
+              End Sub)
+    End Sub
+
+    <Fact>
+    Sub Registrierung_speichert_Adresse_und_laesst_den_Status()
+        AufUi(Sub()
+                  NeueKasse()
+                  Dim reg = Application.OpenForms.OfType(Of Registrierung)().Single()
+                  reg.TxEmail.Text = "kasse@verein.example"
+                  reg.TxCode.Text = "1234-5678"
+                  reg.BtSpeichern.PerformClick()
+                  Dim zeile = Abfrage("SELECT Status, Emailadresse, Code FROM Registrierung").Rows(0)
+                  Assert.Equal({"0", "kasse@verein.example", "1234-5678"}, zeile.ItemArray.Select(Function(x) CStr(x)))
+                  Assert.Contains("FREEWARE", NeueKasse(behalteDaten:=True).Text)
+              End Sub)
+    End Sub
+
 End Class

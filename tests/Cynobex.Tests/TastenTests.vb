@@ -1,6 +1,5 @@
 ''' <summary>The keys of the main window whose handlers switch the till's modes.</summary>
 Public Class TastenTests
-    Const Cola = "UPDATE Tastenbelegung SET Artikel = 'Cola', Preis = '2,50', Pfand = '0,00' WHERE Taste = 1;"
 
     Private Shared Function BonZeilen() As DataRow()
         Return Abfrage("SELECT * FROM Bon ORDER BY Autowert").Rows.Cast(Of DataRow).ToArray()

@@ -15,6 +15,9 @@ Module Umgebung
     ''' <summary>What the next message boxes answer, and the texts they showed.</summary>
     Public Antwort As DialogResult = DialogResult.Yes
     Public ReadOnly Meldungen As New List(Of String)
+    ''' <summary>Keys as the key editor stores them: Cola 2,50 at 19 %, Brezel 1,20 at 7 %.</summary>
+    Public Const Cola = "UPDATE Tastenbelegung SET Artikel = 'Cola', Preis = '2,50', Pfand = '0,00' WHERE Taste = 1; "
+    Public Const ZweiTasten = Cola & "UPDATE Tastenbelegung SET Artikel = 'Brezel', Preis = '1,20', Pfand = '0,00', MwSt = '7,00', UStID = 2 WHERE Taste = 2;"
 
     Private ReadOnly Auftraege As New BlockingCollection(Of Action)
     Private UiThread As Thread
@@ -79,6 +82,16 @@ Module Umgebung
         Warten(500)
         Return k
     End Function
+
+    ''' <summary>Types a password as after the double click on the display line, then Enter.</summary>
+    Sub Passwort(k As Kasse, ziffern As String)
+        k.Passworteingabe = True
+        k.Label2.Text = "Passwort: "
+        For Each z In ziffern
+            CType(k.GroupBox1.Controls("Eingabe" & z), Button).PerformClick()
+        Next
+        k.EnterButton.PerformClick()
+    End Sub
 
     Sub Warten(ms As Integer)
         Dim ende = Date.Now.AddMilliseconds(ms)
