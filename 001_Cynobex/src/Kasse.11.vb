@@ -971,7 +971,7 @@ Partial Public Class Kasse
 
         'Rendering
 
-        Dim renderer As New PdfDocumentRenderer(True)
+        Dim renderer As New PdfDocumentRenderer()
         renderer.Document = doc
         renderer.RenderDocument()
 
