@@ -102,7 +102,6 @@ Partial Public Class Kasse
         Dim cbGesamt As New OleDbCommandBuilder(daGesamt)
         Try
             con.Open()
-            daBelegDruck.Fill(dsBelegDruck, "BelegDruck")
             For Each drBon In TableBon.Rows
                 drGesamt = dsGesamt.Tables("Gesamt").NewRow()
                 For Each Spalte In TableBon.Columns
