@@ -91,7 +91,7 @@ Partial Public Class Kasse
             End If
         End If
 
-        If My.Settings.DruckerSeriell Then SeriellDrucken()
+        If My.Settings.DruckerSeriell And Not My.Settings.Drucker1 Then SeriellDrucken()
         If My.Settings.Drucker1 Or My.Settings.Drucker2 Or My.Settings.Drucker3 Then Drucken()
         Protokoll_Txt("Zahlart: " & Zahlart & "  Summe: " & Format(G_Summe, "##0.00"))
 

@@ -115,7 +115,7 @@ Partial Public Class Kasse
                 table = dsSchluessel.Tables("Schluessel")
                 For Each row In table.Rows
                     If CStr(row("Code")) = AktivSchluessel Then
-                        BedienungsNr = TableCounter
+                        BedienungsNr = row("Nr")
                         Label1.Text = "K" & TableCounter
                         ToolStripStatusLabel4.Text = "K" & TableCounter
                         Z_BedBericht.Text = "Z-Kellner " & TableCounter

@@ -351,6 +351,7 @@ Partial Public Class Kasse
                 Passworteingabe = False
                 StornoAktiv = True
                 StornoAktivieren = False
+                Passwort = ""
 
             End If
 
@@ -556,8 +557,16 @@ Partial Public Class Kasse
     ''' Enter fires when focus moves into the keypad from another control, not on clicks within it.
     ''' </summary>
     Private Sub GroupBox1_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GroupBox1.Enter
+        If FokusImZiffernblock Then Exit Sub ' Mono raises Enter on every click within the keypad
+        FokusImZiffernblock = True
         Label2.Text = ""
         Label3.Text = ""
+    End Sub
+
+    Private FokusImZiffernblock As Boolean
+
+    Private Sub GroupBox1_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GroupBox1.Leave
+        FokusImZiffernblock = False
     End Sub
 
     Private Sub TLaden_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TLaden.Click

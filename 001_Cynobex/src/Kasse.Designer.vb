@@ -1231,6 +1231,7 @@ Partial Class Kasse
         DataGridView1.Name = "DataGridView1"
         DataGridView1.ReadOnly = True
         DataGridView1.RowHeadersVisible = False
+        DataGridView1.RowTemplate.Height = 30
         DataGridView1.SelectionMode = DataGridViewSelectionMode.FullRowSelect
         DataGridView1.Size = New Size(510, 258)
         ' 

@@ -34,9 +34,9 @@ Partial Class Kundendisplay
         '
         Me.Label1.Font = New System.Drawing.Font("Arial", 24.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label1.ForeColor = System.Drawing.Color.White
-        Me.Label1.Location = New System.Drawing.Point(12, 12)
+        Me.Label1.Location = New System.Drawing.Point(4, 2)
         Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(110, 50)
+        Me.Label1.Size = New System.Drawing.Size(86, 56)
         Me.Label1.TabIndex = 0
         Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
@@ -45,9 +45,9 @@ Partial Class Kundendisplay
         Me.Label2.AutoEllipsis = True
         Me.Label2.Font = New System.Drawing.Font("Arial", 24.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label2.ForeColor = System.Drawing.Color.White
-        Me.Label2.Location = New System.Drawing.Point(122, 12)
+        Me.Label2.Location = New System.Drawing.Point(90, 2)
         Me.Label2.Name = "Label2"
-        Me.Label2.Size = New System.Drawing.Size(506, 50)
+        Me.Label2.Size = New System.Drawing.Size(330, 56)
         Me.Label2.TabIndex = 1
         Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
@@ -55,9 +55,9 @@ Partial Class Kundendisplay
         '
         Me.Label3.Font = New System.Drawing.Font("Arial", 32.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label3.ForeColor = System.Drawing.Color.White
-        Me.Label3.Location = New System.Drawing.Point(200, 70)
+        Me.Label3.Location = New System.Drawing.Point(420, 2)
         Me.Label3.Name = "Label3"
-        Me.Label3.Size = New System.Drawing.Size(340, 60)
+        Me.Label3.Size = New System.Drawing.Size(136, 56)
         Me.Label3.TabIndex = 2
         Me.Label3.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
@@ -65,9 +65,9 @@ Partial Class Kundendisplay
         '
         Me.Label4.Font = New System.Drawing.Font("Arial", 32.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label4.ForeColor = System.Drawing.Color.White
-        Me.Label4.Location = New System.Drawing.Point(540, 70)
+        Me.Label4.Location = New System.Drawing.Point(556, 2)
         Me.Label4.Name = "Label4"
-        Me.Label4.Size = New System.Drawing.Size(88, 60)
+        Me.Label4.Size = New System.Drawing.Size(80, 56)
         Me.Label4.TabIndex = 3
         Me.Label4.Text = "€"
         Me.Label4.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -76,9 +76,9 @@ Partial Class Kundendisplay
         '
         Me.Label6.Font = New System.Drawing.Font("Arial", 32.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label6.ForeColor = System.Drawing.Color.Yellow
-        Me.Label6.Location = New System.Drawing.Point(12, 150)
+        Me.Label6.Location = New System.Drawing.Point(4, 58)
         Me.Label6.Name = "Label6"
-        Me.Label6.Size = New System.Drawing.Size(528, 60)
+        Me.Label6.Size = New System.Drawing.Size(552, 56)
         Me.Label6.TabIndex = 4
         Me.Label6.Text = "Summe: 0,00"
         Me.Label6.TextAlign = System.Drawing.ContentAlignment.MiddleRight
@@ -87,9 +87,9 @@ Partial Class Kundendisplay
         '
         Me.Label5.Font = New System.Drawing.Font("Arial", 32.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label5.ForeColor = System.Drawing.Color.Yellow
-        Me.Label5.Location = New System.Drawing.Point(540, 150)
+        Me.Label5.Location = New System.Drawing.Point(556, 58)
         Me.Label5.Name = "Label5"
-        Me.Label5.Size = New System.Drawing.Size(88, 60)
+        Me.Label5.Size = New System.Drawing.Size(80, 56)
         Me.Label5.TabIndex = 5
         Me.Label5.Text = "€"
         Me.Label5.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -99,7 +99,7 @@ Partial Class Kundendisplay
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.Black
-        Me.ClientSize = New System.Drawing.Size(640, 225)
+        Me.ClientSize = New System.Drawing.Size(640, 116)
         Me.Controls.Add(Me.Label5)
         Me.Controls.Add(Me.Label6)
         Me.Controls.Add(Me.Label4)
@@ -107,6 +107,8 @@ Partial Class Kundendisplay
         Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.Label1)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
+        Me.Location = New System.Drawing.Point(266, 897) 'below the centred till on 1280x1024
         Me.MaximizeBox = False
         Me.Name = "Kundendisplay"
         Me.Text = "Kundendisplay"

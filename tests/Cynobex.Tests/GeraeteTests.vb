@@ -64,16 +64,21 @@ Public Class GeraeteTests
     End Sub
 
     <Fact>
-    Sub Serieller_Bondrucker_bekommt_den_Bon()
+    Sub Serieller_Bondrucker_bekommt_den_Bon_nur_ohne_Drucker1()
         AufUi(Sub()
                   NeueKasse(sql:=ZweiTasten)
                   Dim s = Cynobex.My.MySettings.Default
                   s.DruckerSeriell = True : s.DruckerComPort = "/tmp/ttyCynobexDrucker" : s.Save()
                   Dim ab = Laenge(Seriell & "drucker-seriell.bin")
                   Dim k = NeueKasse(behalteDaten:=True)
+                  s.Drucker1 = True : s.DruckerName1 = "Bondrucker1"
+                  k.Button2.PerformClick()
+                  k.Istgleich.PerformClick()
+                  s.Drucker1 = False
                   k.Button1.PerformClick()
                   k.Istgleich.PerformClick()
                   Dim bon = Empfangen(Seriell & "drucker-seriell.bin", ab, ChrW(29) & "V1")
+                  Assert.DoesNotContain("Brezel", bon)
                   Assert.Contains(" CYNOBEX FREEWARE ", bon)
                   Assert.Contains("1 x Cola", bon)
                   Assert.Contains("Summe: 2,50 EUR" & vbLf, bon)

@@ -60,6 +60,24 @@ Public Class KasseTests
     End Sub
 
     <Fact>
+    Sub Kellnerschluessel_bucht_auf_die_Nummer_seiner_Zeile()
+        AufUi(Sub()
+                  Dim k = NeueKasse(sql:=Cola & "UPDATE Schluessel SET Code = 'K' || ID WHERE ID IN (3, 23);")
+                  Cynobex.My.MySettings.Default.Kellnermodus = True
+                  For Each code In {"K3", "K23"}
+                      ' As SerialPort2_DataReceived hands the reader's code to the window.
+                      GetType(Kasse).GetField("PufferString", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(k, code)
+                      k.Invoke(CType(GetType(Kasse).GetField("SerRecDaten", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(k), [Delegate]))
+                      k.Button1.PerformClick()
+                      k.Istgleich.PerformClick()
+                  Next
+                  Assert.Equal({3L, 100L}, Abfrage("SELECT Bednr FROM Gesamt ORDER BY Autowert").Rows.Cast(Of DataRow).Select(Function(r) CLng(r(0))))
+                  Assert.Equal(1, Abfrage("SELECT * FROM Bedienung3").Rows.Count)
+                  Assert.Equal(1, Abfrage("SELECT * FROM Bedienung100").Rows.Count)
+              End Sub)
+    End Sub
+
+    <Fact>
     Sub Anfangsbestand_wird_als_Wechselgeld_gefunden()
         AufUi(Sub()
                   Dim k = NeueKasse()

@@ -51,13 +51,28 @@ Public Class TastenTests
     End Sub
 
     <Fact>
-    Sub Tischnummer_erreicht_die_Bonzeilen()
+    Sub Tischnummer_erreicht_Statuszeile_und_Bonzeilen()
         AufUi(Sub()
                   Dim k = NeueKasse(sql:=Cola)
-                  For Each t In {k.EingabeTnr, k.Eingabe7, k.EnterButton, k.Button1}
+                  ' As a mouse click does, focus moves to each key before its click.
+                  For Each t In {k.EingabeTnr, k.Eingabe1, k.Eingabe2, k.EnterButton, k.Button1}
+                      t.Focus()
                       t.PerformClick()
                   Next
-                  Assert.Equal(7L, CLng(BonZeilen().Single()("Tischnr")))
+                  Assert.Equal("Tischnr: 12", k.ToolStripStatusLabel5.Text)
+                  Assert.Equal(12L, CLng(BonZeilen().Single()("Tischnr")))
+              End Sub)
+    End Sub
+
+    <Fact>
+    Sub Nach_Storno_Passwort_oeffnet_1905_den_Programmiermodus()
+        AufUi(Sub()
+                  Dim k = NeueKasse()
+                  For Each t In {k.BtStorno, k.Eingabe1, k.Eingabe2, k.EnterButton}
+                      t.PerformClick()
+                  Next
+                  Passwort(k, "1905")
+                  Assert.Equal(1, k.Progmodus)
               End Sub)
     End Sub
 
