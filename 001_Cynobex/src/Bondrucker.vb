@@ -116,6 +116,7 @@ Namespace Bondrucker
                     info.RedirectStandardInput = True
                     info.RedirectStandardOutput = True
                     info.RedirectStandardError = True
+                    info.StandardErrorEncoding = Text.Encoding.UTF8
                     Using lp As Diagnostics.Process = Diagnostics.Process.Start(info)
                         Dim bytes() As Byte = ToArray()
                         lp.StandardInput.BaseStream.Write(bytes, 0, bytes.Length)

@@ -102,7 +102,6 @@ Partial Class EinstellungenForm
         '
         'btnSpeichern
         '
-        Me.btnSpeichern.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.btnSpeichern.Location = New System.Drawing.Point(200, 180)
         Me.btnSpeichern.Name = "btnSpeichern"
         Me.btnSpeichern.Size = New System.Drawing.Size(90, 32)

@@ -26,8 +26,8 @@ Friend Class EinstellungenForm
     Private Sub OnSpeichern()
         If String.IsNullOrWhiteSpace(txtIp.Text) Then
             MessageBox.Show("Bitte eine IP-Adresse eingeben.", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
-            ' Save carries DialogResult.OK, so clearing it keeps the dialog open after rejected
-            ' input; the same applies below.
+            ' The dialog closes with OK only once the settings are saved; rejected input keeps it
+            ' open, the same applies below.
             Me.DialogResult = DialogResult.None
             Return
         End If
@@ -52,5 +52,6 @@ Friend Class EinstellungenForm
         s.Port = port
         s.ZvtPassword = zvtPassword
         s.Save()
+        Me.DialogResult = DialogResult.OK
     End Sub
 End Class

@@ -63,7 +63,7 @@ Namespace Global.Microsoft.Office.Interop.Excel
                     If Not Werte.TryGetValue(New Drawing.Point(Spalte, Zeile), Wert) OrElse Wert Is Nothing OrElse IsDBNull(Wert) Then Continue For
                     Dim Anzeige As String = Wert.ToString()
                     For Each Format As KeyValuePair(Of Range, String) In Formate
-                        If IsNumeric(Wert) And Not TypeOf Wert Is String And Format.Key.Enthaelt(Zeile, Spalte) Then Anzeige = Strings.Format(Wert, Format.Value)
+                        If IsNumeric(Wert) And Not TypeOf Wert Is String And Not TypeOf Wert Is Boolean And Format.Key.Enthaelt(Zeile, Spalte) Then Anzeige = Strings.Format(Wert, Format.Value)
                     Next
                     If Anzeige.Contains(";") Or Anzeige.Contains("""") Or Anzeige.Contains(vbLf) Then Anzeige = """" & Anzeige.Replace("""", """""") & """"
                     Csv.Append(Anzeige)

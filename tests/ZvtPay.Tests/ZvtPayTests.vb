@@ -121,27 +121,34 @@ Public Class ZvtPayTests
         ' ZvtPay's settings class, run here in the test process, keeps its user.config under _home.
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", _home)
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", _home)
-        Using f As New EinstellungenForm()
-            f.Show()
-            For Each bad In {({"", "4711", "1"}), ({"127.0.0.1", "70000", "1"}), ({"127.0.0.1", "4711", "1000000"})}
-                f.txtIp.Text = bad(0)
-                f.txtPort.Text = bad(1)
-                f.txtPasswort.Text = bad(2)
-                ' The refusal shows a message box, closed with Enter.
-                Dim closer As New Thread(Sub()
-                                             Thread.Sleep(1500)
-                                             Keys(Enter)
-                                         End Sub)
-                closer.Start()
-                f.btnSpeichern.PerformClick()
-                closer.Join()
-                Assert.Equal(DialogResult.None, f.DialogResult)
-            Next
-            f.txtPasswort.Text = "123456"
-            f.btnSpeichern.PerformClick()
-            Assert.Equal(DialogResult.OK, f.DialogResult)
-        End Using
         Dim s = Global.ZvtPay.My.MySettings.Default
+        Dim eingaben = {({"", "4711", "1"}), ({"127.0.0.1", "abc", "1"}), ({"127.0.0.1", "4711", "1000000"}), ({"127.0.0.1", "4711", "123456"})}
+        Dim geklickt = 0, vorherGespeichert = False
+        ' Shown modally as the program shows it; each entry is typed and saved from the dialog's own loop.
+        Using f As New EinstellungenForm(), t As New Windows.Forms.Timer With {.Interval = 500, .Enabled = True}
+            AddHandler t.Tick, Sub()
+                                   t.Stop()
+                                   s.Reload()
+                                   vorherGespeichert = vorherGespeichert Or s.Port = 4711
+                                   f.txtIp.Text = eingaben(geklickt)(0)
+                                   f.txtPort.Text = eingaben(geklickt)(1)
+                                   f.txtPasswort.Text = eingaben(geklickt)(2)
+                                   geklickt += 1
+                                   ' A refusal shows a message box, closed with Enter.
+                                   Dim closer As New Thread(Sub()
+                                                                Thread.Sleep(1500)
+                                                                If geklickt < eingaben.Length Then Keys(Enter)
+                                                            End Sub)
+                                   closer.Start()
+                                   f.btnSpeichern.PerformClick()
+                                   closer.Join()
+                                   t.Start()
+                               End Sub
+            Assert.Equal(DialogResult.OK, f.ShowDialog())
+        End Using
+        ' The dialog stayed open through the three refusals, which saved nothing.
+        Assert.Equal(4, geklickt)
+        Assert.False(vorherGespeichert)
         s.Reload()
         Assert.Equal({"127.0.0.1", "4711", "123456"}, {s.IP, s.Port.ToString(), s.ZvtPassword.ToString()})
     End Sub
