@@ -202,6 +202,7 @@ Partial Public Class Einstellung
         ' Startmerker is False.
         If dtgesamt.Rows.Count > 0 And TSEaktiv.Checked And Startmerker = True Then
             MsgBox("Die TSE kann nur mit Kassenstand NULL aktiviert werden. Machen sie zuerst einen Z-Abschluß! ")
+            TSEaktiv.Checked = False
             Exit Sub
         End If
         My.Settings.TSEaktiv = TSEaktiv.Checked
@@ -227,9 +228,14 @@ Partial Public Class Einstellung
         ' on USt.
         Dim dscom As New OleDb.OleDbCommandBuilder(adapter)
         Kasse.con.Open()
-        ' Only rows of dtdgv whose state is added, modified or deleted are written.
-        adapter.Update(dtdgv)
-        Kasse.con.Close()
+        Try
+            ' Only rows of dtdgv whose state is added, modified or deleted are written.
+            adapter.Update(dtdgv)
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        Finally
+            Kasse.con.Close()
+        End Try
     End Sub
 
     Private Sub TxPasswortNeu_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TxPasswortNeu.KeyPress
@@ -293,8 +299,8 @@ Partial Public Class Einstellung
 
     Private Sub BtAnfBestBuchen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAnfBestBuchen.Click
         ' CSng parses with the current culture, so under German settings "12,50" gives 12.5. An
-        ' empty box throws here.
-        If CSng(TxtAnfangsBest.Text) > 0 Then
+        ' empty box, or one holding only a comma, counts as 0.
+        If IsNumeric(TxtAnfangsBest.Text) AndAlso CSng(TxtAnfangsBest.Text) > 0 Then
             ' The amount is passed twice, and the timestamp is UTC written without a zone suffix.
             Kasse.INSERT_Bon_Datarow(1, "Anfangsbestand", CSng(TxtAnfangsBest.Text), CSng(TxtAnfangsBest.Text), 0, 0, 0, 1, "0", 0, DateTime.UtcNow.ToString("yyyy-MM-ddTHH:mm:ss"), 0, Kasse.BonNr, 1, "Beleg", "Wechselgeld", "Anfangsbestand", "Bar", "1", 1)
             Kasse.Istgleichfunktion("Bar")

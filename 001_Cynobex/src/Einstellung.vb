@@ -146,8 +146,8 @@ Partial Public Class Einstellung
         ' number, 3 colour and 4 name.
         BedienungNr.Text = Kasse.dsSchluessel.Tables(0).Rows(0).Item(2)
         Schluesselcode.Text = Kasse.dsSchluessel.Tables(0).Rows(0).Item(1)
-        If CStr(Kasse.dsSchluessel.Tables(0).Rows(0).Item(4)) = "" Then BedName.Text = "" Else BedName.Text = Kasse.dsSchluessel.Tables(0).Rows(0).Item(4)
-        Farbe.Text = Kasse.dsSchluessel.Tables(0).Rows(0).Item(3)
+        If Kasse.dsSchluessel.Tables(0).Rows(0).Item(4).ToString = "" Then BedName.Text = "" Else BedName.Text = Kasse.dsSchluessel.Tables(0).Rows(0).Item(4)
+        Farbe.Text = Kasse.dsSchluessel.Tables(0).Rows(0).Item(3).ToString
         IndexNr.Text = Kasse.dsSchluessel.Tables(0).Rows(0).Item(0)
 
         dtdgv = New DataTable

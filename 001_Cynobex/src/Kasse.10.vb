@@ -19,9 +19,12 @@ Partial Public Class Kasse
 
         ' con must be closed on entry, otherwise Open throws.
         con.Open()
-        WG_Table.Clear()
-        WGAdapter.Fill(WG_Table, "WG_Table")
-        con.Close()
+        Try
+            WG_Table.Clear()
+            WGAdapter.Fill(WG_Table, "WG_Table")
+        Finally
+            con.Close()
+        End Try
 
         ' Grouping on the single filtered GV_Typ yields at most one row; no opening-balance
         ' entries yield none, so zero is returned.

@@ -951,8 +951,8 @@ Partial Public Class Kasse
             row = table.AddRow()
             row.Cells(0).AddParagraph(I("Taste"))
             row.Cells(1).AddParagraph(I("Artikel"))
-            row.Cells(2).AddParagraph(I("GehtNet"))
-            row.Cells(3).AddParagraph(I("Farbe"))
+            row.Cells(2).AddParagraph(I("GehtNet").ToString)
+            row.Cells(3).AddParagraph(I("Farbe").ToString)
             row.Cells(4).AddParagraph(I("Aktiv"))
             ' A key without a tax rate gets an empty cell rather than a bare "%".
             If IsDBNull(I("MwSt")) Then
@@ -963,7 +963,7 @@ Partial Public Class Kasse
                 row.Cells(5).AddParagraph(Format(I("MwSt"), "#0.0") + "%")
             End If
             row.Cells(6).AddParagraph(I("BonNichtDrucken"))
-            row.Cells(7).AddParagraph(I("UStID"))
+            row.Cells(7).AddParagraph(I("UStID").ToString)
             row.Cells(8).AddParagraph(I("Pfand"))
 
         Next I

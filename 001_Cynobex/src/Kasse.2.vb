@@ -147,7 +147,7 @@ Partial Public Class Kasse
                 MessageBox.Show(ex.Message, "Fehler",
                           MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Finally
-
+                con.Close()
 
             End Try
         Else
@@ -170,8 +170,8 @@ Partial Public Class Kasse
             For Each row In table.Rows
 
                 If CInt(row("Nr")) = KellnerNr Then
-                    BName = CStr(row("BedName"))
-                    BFarbe = CStr(row("Farbe"))
+                    BName = row("BedName").ToString
+                    BFarbe = row("Farbe").ToString
                     Exit For
                 End If
             Next
@@ -185,7 +185,7 @@ Partial Public Class Kasse
             MessageBox.Show(ex.Message, "Fehler",
                           MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         Finally
-
+            con.Close()
         End Try
     End Function
 
@@ -311,7 +311,7 @@ Partial Public Class Kasse
         Catch ex As OleDbException
             MessageBox.Show(ex.Message)
         Finally
-
+            con.Close()
         End Try
 
         DataGridView1.SelectionMode = DataGridViewSelectionMode.FullRowSelect
@@ -587,17 +587,19 @@ Partial Public Class Kasse
 
             br = New SolidBrush(tp.BackColor)
             g.FillRectangle(br, e.Bounds)
-
+            br.Dispose()
             br = New SolidBrush(tp.ForeColor)
             g.DrawString(s, TabControl1.Font, br, r, sf)
         Else
             br = New SolidBrush(Color.WhiteSmoke)
             g.FillRectangle(br, e.Bounds)
-
+            br.Dispose()
             br = New SolidBrush(Color.Black)
             g.DrawString(s, TabControl1.Font, br, r, sf)
 
         End If
+        br.Dispose()
+        sf.Dispose()
 
     End Sub
 

@@ -588,7 +588,7 @@ Partial Public Class Kasse
             dsBon.Clear()
             daBon.Fill(dsBon, "Bon")
 
-            ' Closed explicitly because this Try has no Finally that closes the connection.
+            ' Closed here, and in Finally when an error comes first.
             con.Close()
 
             x = 0
@@ -638,6 +638,7 @@ Partial Public Class Kasse
         Catch ex As OleDbException
             MessageBox.Show(ex.Message, "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         Finally
+            con.Close()
             Me.DataGridView1.Refresh()
             Me.DataGridView1.ClearSelection()
         End Try

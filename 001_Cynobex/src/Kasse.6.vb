@@ -36,9 +36,12 @@ Partial Public Class Kasse
         ' This load sits outside the Try, so an OleDbException here goes to the caller instead of
         ' the message box below.
         con.Open()
-        AuswertAdp.Clear()
-        AddAdapter9.Fill(AuswertAdp)
-        con.Close()
+        Try
+            AuswertAdp.Clear()
+            AddAdapter9.Fill(AuswertAdp)
+        Finally
+            con.Close()
+        End Try
         Dim Rechnungstable As DataRow
         ' Fill without a table name creates the table "Table", which every query in this method
         ' reads back.
@@ -636,6 +639,7 @@ Partial Public Class Kasse
             ' Only OleDbException is handled, and only for code inside the Try. Any other
             ' exception propagates to the caller. Tickets already sent before the error stay
             ' printed.
+            con.Close()
             MessageBox.Show(ex.Message, "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Exit Try
         End Try

@@ -33,9 +33,12 @@ Partial Public Class Kasse
         ' The connection is opened only for the Fill and closed straight after, so it is never
         ' left open while the slower serial output runs.
         con.Open()
-        dsSQL1.Clear()
-        daSQL1.Fill(dsSQL1)
-        con.Close()
+        Try
+            dsSQL1.Clear()
+            daSQL1.Fill(dsSQL1)
+        Finally
+            con.Close()
+        End Try
         ' Fill on a new DataSet with no table name names the result "Table", which is why that
         ' name is used here.
         Dim tblSQL1 As DataTable = dsSQL1.Tables("Table")
@@ -720,8 +723,9 @@ Partial Public Class Kasse
             Passwort = Passwort & "0"
         Else
             If GegebenAktiv Then 'Eingabe Bezahlmodus
-                ' A leading zero is ignored while the tendered amount is still empty.
-                If Wert = "" Then
+                ' A leading zero is ignored while the tendered amount is still empty or a preset,
+                ' which the next digit replaces.
+                If Wert = "" Or Festwert Then
                 Else
                     Wert = Wert & 0
                 End If

@@ -345,7 +345,7 @@ Partial Public Class Kasse
         ' programming-mode branch below is skipped. A non-matching entry falls through to that
         ' branch.
         If StornoAktivieren = True Then
-            If Passwort = "12" Then
+            If Passwort = My.Settings.Stornopasswort Then
                 BtStorno.BackColor = Color.Yellow
                 btStorno2.BackColor = Color.Yellow
                 Passworteingabe = False
@@ -361,7 +361,7 @@ Partial Public Class Kasse
                 passwort2 = Testz.Entschlüsseln(My.Settings.Startwort, "21")
 
             End If
-            If Passwort = "1905" Or Passwort = passwort2 Then
+            If (Passwort = "1905" And My.Settings.Startwort = "1905") Or Passwort = passwort2 Then
 
                 Progmodus = 1
                 Label2.Text = "Programmiermodus aktiv"
@@ -605,14 +605,14 @@ Partial Public Class Kasse
 
             Try
                 con.Open()
-                ' Every stored row is deleted first because rows loaded by ReadXml count as new
-                ' and Update inserts them. Without the delete, the old rows would remain beside
-                ' the inserted ones.
-                myCommand.ExecuteNonQuery()
                 ' Clearing first stops the file's rows from being merged into those already in the
                 ' DataSet.
                 dsTasten.Clear()
                 dsTasten.ReadXml(datei.FileName)
+                ' Every stored row is deleted once the file has been read, because rows loaded by
+                ' ReadXml count as new and Update inserts them. Without the delete, the old rows
+                ' would remain beside the inserted ones.
+                myCommand.ExecuteNonQuery()
 
                 ' Columns that older files lack arrive as DBNull, and each gets a default before
                 ' the row is written.
@@ -659,6 +659,10 @@ Partial Public Class Kasse
                 ButtonsAktivieren()
             Catch ex As Exception
                 MsgBox(ex.Message)
+                ' The keys go back to the rows as stored; a file that cannot be read leaves them
+                ' unchanged.
+                dsTasten.Clear()
+                daTasten.Fill(dsTasten, "Tastenbelegung")
             Finally
                 ' The connection is closed even when loading fails. A failure after the DELETE
                 ' leaves only the rows written so far.

@@ -208,6 +208,7 @@ Partial Public Class Kasse
                 ' The file goes to Documents\Cynobex2\DSFinV_K2.4, in a folder per DateString
                 ' and then per Z_NR.
                 se1.ExportMoreData(serialNumberKey, startTransactionNumber, 0, My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\Cynobex2\DSFinV_K2.4\" & DateString & "\" & My.Settings.Z_NR & "\ExportMoreData.tar")
+                Dim Exportiert As Boolean = Not se1.SeError
                 If se1.SeError = True Then
                     TSE_Txt("ExportMoreDataToFile: " & se1.ReturnCode.ToString)
                 Else
@@ -223,14 +224,16 @@ Partial Public Class Kasse
 
                 ' This runs after both export attempts and the counter read, so data up to the
                 ' current signature counter has been written out before it is purged. It is
-                ' not skipped when one of those calls set SeError.
-                se1.DeleteStoredDataUpTo(serialNumberKey, transactionNr)
-                If se1.SeError = True Then
-                    TSE_Txt("DeleteStoredDataUpTo: " & se1.ReturnCode.ToString)
-                Else
-                    TSE_Txt("DeleteStoredDataUpTo: " & CStr(transactionNr))
+                ' skipped when the export to file failed, so nothing is purged that was not saved.
+                If Exportiert Then
+                    se1.DeleteStoredDataUpTo(serialNumberKey, transactionNr)
+                    If se1.SeError = True Then
+                        TSE_Txt("DeleteStoredDataUpTo: " & se1.ReturnCode.ToString)
+                    Else
+                        TSE_Txt("DeleteStoredDataUpTo: " & CStr(transactionNr))
+                    End If
+                    startTransactionNumber = transactionNr
                 End If
-                startTransactionNumber = transactionNr
 
                 se1.LogOut("Admin")
                 If se1.SeError = True Then
@@ -488,7 +491,7 @@ Partial Public Class Kasse
 
             Catch ex As Exception
                 MessageBox.Show(ex.Message, "Fehler beim Senden ...")
-                Exit Sub
+                Throw
             End Try
 
         End If
@@ -616,7 +619,7 @@ Partial Public Class Kasse
 
                 Catch ex As Exception
                     MessageBox.Show(ex.Message, "Fehler beim Senden ...")
-                    Exit Sub
+                    Throw
                 End Try
             End With
         End If

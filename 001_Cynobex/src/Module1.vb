@@ -390,7 +390,7 @@ Module Module1
             Case "ß"
               A = A & Chr(225)
             Case "€"
-              A = A & Chr(8364)
+              A = A & ChrW(8364)
             Case Else
               A = A & Z
           End Select

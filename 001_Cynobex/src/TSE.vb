@@ -2000,6 +2000,8 @@ Public Class TSE
         ' not less than 2048.
         While (ofs + 512 * 2) < tarArchive.Length  ' TAR archive has to have at least 2 empty blocks
 
+            ' A zero block ends the archive; writers often pad with more than two of them.
+            If tarArchive(ofs) = 0 Then Exit While
             ' The size field is 12 bytes of octal ASCII at header offset 124. NUL padding is
             ' trimmed before parsing with base 8, so "00000000144" followed by NUL gives 100.
             len = Convert.ToInt32(Encoding.ASCII.GetString(tarArchive, ofs + 124, 12).Trim(New Char() {Chr(0)}), 8)

@@ -27,6 +27,7 @@ Public Class Tastatur
     End Sub
 
     Private Sub Button13_Click(sender As Object, e As EventArgs) Handles Button13.Click
+        AppActivate("Cynobex")
         If Shift Then
 
             SendKeys.Send("Q")

@@ -70,16 +70,17 @@ Public Class TastenDesign
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Uebernehmen.Click
         Dim Preis As Double
         Dim i As Integer
-        Dim ArtikelFound As Boolean = False
-        Dim PreisFound As Boolean = False
-        Dim PfandFound As Boolean = False
+        Dim ArtikelFound As Boolean = True
+        Dim PreisFound As Boolean = True
+        Dim PfandFound As Boolean = True
 
         Dim Taste As Integer
         Taste = Kasse.Taste
 
-        ' The message does not stop saving, and an empty price is stored as 0,00.
+        ' An article without a price is not saved; the dialog stays open for the price.
         If CBArtikel.Text.Length > 0 And CBPreis.Text.Length = 0 Then
             MsgBox("Sie haben keinen Preis eingegeben!", MsgBoxStyle.OkOnly, "Eingabe nicht erlaubt!")
+            Exit Sub
         End If
 
 
@@ -118,9 +119,8 @@ Public Class TastenDesign
 
         'Auf vorhandenen Artikel prüfen
         i = 0
-        ' The flag ends True only when the table has rows and none of them matches, and a True
-        ' flag means the article is added. On an empty table the flag stays False and nothing is
-        ' added. The price and deposit loops below work the same way.
+        ' The flag ends True when no row matches, also on an empty table, and a True flag means
+        ' the article is added. The price and deposit loops below work the same way.
         For i = 0 To Kasse.dsArtikel.Tables(0).Rows.Count - 1 Step 1
             If CStr(Kasse.dsArtikel.Tables(0).Rows(i).Item(1)) = CBArtikel.Text Then
                 ArtikelFound = False

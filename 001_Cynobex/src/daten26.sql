@@ -15,7 +15,7 @@ CREATE TABLE Tastenbelegung (Taste INT PRIMARY KEY, Artikel TEXT, Preis TEXT, Fa
 WITH RECURSIVE n(Taste) AS (SELECT 1 UNION ALL SELECT Taste + 1 FROM n WHERE Taste < 76)
 INSERT INTO Tastenbelegung SELECT Taste, '', '', '', 0, '19,00', 0, 1, 0, '', 1 FROM n;
 
--- Lists offered by the key editor. Each needs a first row: an entry is only added to a list that has rows.
+-- Lists offered by the key editor.
 CREATE TABLE Artikel (ID INTEGER PRIMARY KEY AUTOINCREMENT, Artikel TEXT);
 CREATE TABLE Preise (ID INTEGER PRIMARY KEY AUTOINCREMENT, Preis TEXT);
 CREATE TABLE Pfand (ID INTEGER PRIMARY KEY AUTOINCREMENT, Pfand TEXT);

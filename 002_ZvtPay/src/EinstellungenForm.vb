@@ -13,8 +13,6 @@ Friend Class EinstellungenForm
 
     Private Sub LoadSettings()
         Dim s = My.MySettings.Default
-        ' Forced off in memory on every load; it reaches disk only if Save is clicked.
-        s.BonAmTerminal = False
 
         txtIp.Text = s.IP
         txtPort.Text = s.Port.ToString()

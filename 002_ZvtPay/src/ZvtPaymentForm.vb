@@ -88,10 +88,9 @@ Friend Class ZvtPaymentForm
     End Sub
 
     Private Shared Function TryParseBetrag(text As String, ByRef value As Decimal) As Boolean
-        ' German format is tried first, so "12,50" gives 12.50 and the invariant fallback accepts
-        ' "12.50". "1.250" already succeeds as 1250 under de-DE, because '.' is the group
-        ' separator there.
-        If Decimal.TryParse(text, NumberStyles.Number, CultureInfo.GetCultureInfo("de-DE"), value) Then
+        ' German format is tried first, so "12,50" gives 12.50, and the invariant fallback accepts
+        ' "12.50". The German try takes no group separators, so the dot is never read as one.
+        If Decimal.TryParse(text, NumberStyles.Number And Not NumberStyles.AllowThousands, CultureInfo.GetCultureInfo("de-DE"), value) Then
             Return True
         End If
 

@@ -21,7 +21,8 @@ Public Class AbschlussTests
     <Fact>
     Sub Z_Gesamtbericht_schreibt_Bericht_und_DSFinVK_und_leert_die_Tabellen()
         AufUi(Sub()
-                  Dim k = NeueKasse(sql:=ZweiTasten)
+                  ' Key 3 has no VAT ID.
+                  Dim k = NeueKasse(sql:=ZweiTasten & "UPDATE Tastenbelegung SET UStID = NULL WHERE Taste = 3;")
                   k.Button1.PerformClick()
                   k.Istgleich.PerformClick()
                   k.Button2.PerformClick()
@@ -67,6 +68,11 @@ Public Class AbschlussTests
                   k.Istgleich.PerformClick()
                   Dim ab = GeraeteTests.Laenge(GeraeteTests.Drucker & "1.bin")
                   Programmiermodus(k)
+                  ' A printer that fails keeps the data for the next try.
+                  Cynobex.My.MySettings.Default.DruckerName1 = "Fehlt"
+                  k.Z_BedBericht.PerformClick()
+                  Assert.Equal(1, Abfrage("SELECT * FROM Bedienung100").Rows.Count)
+                  Cynobex.My.MySettings.Default.DruckerName1 = "Bondrucker1"
                   k.Z_BedBericht.PerformClick()
                   Dim bericht = GeraeteTests.Empfangen(GeraeteTests.Drucker & "1.bin", ab, "UMSATZ: 2,50 EUR")
                   Assert.Contains("Hauptkasse", bericht)
@@ -74,5 +80,18 @@ Public Class AbschlussTests
                   Assert.Equal(0, Abfrage("SELECT * FROM Bedienung100").Rows.Count)
                   Assert.Equal(1, Abfrage("SELECT * FROM Gesamt").Rows.Count)
               End Sub)
+    End Sub
+
+    <Fact>
+    Sub Tar_des_TSE_Exports_endet_am_ersten_Nullblock()
+        ' One file of 5 bytes, padded with zero blocks to a 10240-byte record as tar writers do.
+        Dim tar(10239) As Byte
+        Text.Encoding.ASCII.GetBytes("a.log").CopyTo(tar, 0)
+        Text.Encoding.ASCII.GetBytes("00000000005").CopyTo(tar, 124)
+        Text.Encoding.ASCII.GetBytes("00000000000").CopyTo(tar, 136)
+        Text.Encoding.ASCII.GetBytes("Hallo").CopyTo(tar, 512)
+        Dim datei = TSE.Untar(tar).Single()
+        Assert.Equal("a.log", datei.name)
+        Assert.Equal("Hallo", Text.Encoding.ASCII.GetString(datei.value))
     End Sub
 End Class

@@ -71,7 +71,7 @@ Public Class GeraeteTests
                   s.DruckerSeriell = True : s.DruckerComPort = "/tmp/ttyCynobexDrucker" : s.Save()
                   Dim ab = Laenge(Seriell & "drucker-seriell.bin")
                   Dim k = NeueKasse(behalteDaten:=True)
-                  s.Drucker1 = True : s.DruckerName1 = "Bondrucker1"
+                  s.Drucker1 = True : s.DruckerName1 = "Bondrucker1" : s.Bonfuss1aktiv = True : s.Bonfuss1 = "1 € Pfand je Glas"
                   k.Button2.PerformClick()
                   k.Istgleich.PerformClick()
                   s.Drucker1 = False
@@ -82,6 +82,7 @@ Public Class GeraeteTests
                   Assert.Contains(" CYNOBEX FREEWARE ", bon)
                   Assert.Contains("1 x Cola", bon)
                   Assert.Contains("Summe: 2,50 EUR" & vbLf, bon)
+                  Assert.Contains("1 " & ChrW(&H80) & " Pfand je Glas", bon)
                   Assert.EndsWith(ChrW(29) & "V1" & vbLf, bon)
               End Sub)
     End Sub

@@ -80,7 +80,8 @@ Public Class KasseTests
     <Fact>
     Sub Anfangsbestand_wird_als_Wechselgeld_gefunden()
         AufUi(Sub()
-                  Dim k = NeueKasse()
+                  ' The first waiter key has neither name nor colour.
+                  Dim k = NeueKasse(sql:="UPDATE Schluessel SET BedName = NULL, Farbe = NULL WHERE ID = 1;")
                   Dim einstellung = Cynobex.My.MyProject.Forms.Einstellung
                   einstellung.Show()
                   Dim seite As Control = einstellung.BtAnfBestBuchen
@@ -88,9 +89,25 @@ Public Class KasseTests
                       seite = seite.Parent
                   Loop
                   CType(seite.Parent, TabControl).SelectedTab = CType(seite, TabPage)
+                  einstellung.TxtAnfangsBest.Text = ""
+                  einstellung.BtAnfBestBuchen.PerformClick()
+                  Assert.Contains(Meldungen, Function(m) m.Contains("Wert darf nicht 0 sein!"))
                   einstellung.TxtAnfangsBest.Text = "100"
                   einstellung.BtAnfBestBuchen.PerformClick()
                   Assert.Equal(100.0F, k.Wechselgeld())
+              End Sub)
+    End Sub
+
+    <Fact>
+    Sub Eigenes_Startpasswort_ersetzt_1905()
+        AufUi(Sub()
+                  Dim k = NeueKasse()
+                  ' As the settings page stores a new password.
+                  Cynobex.My.MySettings.Default.Startwort = Testzeit.Verschlüsseln("4711", "21")
+                  Passwort(k, "1905")
+                  Assert.Equal(0, k.Progmodus)
+                  Passwort(k, "4711")
+                  Assert.Equal(1, k.Progmodus)
               End Sub)
     End Sub
 

@@ -120,6 +120,43 @@ Public Class TastenTests
               End Sub)
     End Sub
 
+    ''' <summary>Answers the next file dialog titled titel with the file datei, as a user types it and clicks Open.</summary>
+    Private Shared Sub DateiWaehlen(titel As String, datei As String)
+        Dim t As New Timer With {.Interval = 300, .Enabled = True}
+        AddHandler t.Tick, Sub()
+                               Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Text = titel)
+                               If f Is Nothing Then Return
+                               t.Dispose()
+                               Steuerelemente(f).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = datei
+                               CType(f.AcceptButton, Button).PerformClick()
+                           End Sub
+    End Sub
+
+    Private Shared Function Steuerelemente(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(Steuerelemente(x)))
+    End Function
+
+    <Fact>
+    Sub Tastenbelegung_laden_und_bei_unlesbarer_Datei_behalten()
+        AufUi(Sub()
+                  Dim k = NeueKasse(sql:=Cola)
+                  Passwort(k, "1905")
+                  Dim gut = IO.Path.Combine(Daten, "tasten.xml"), kaputt = IO.Path.Combine(Daten, "kaputt.xml")
+                  ' As TSpeichern writes it.
+                  k.dsTasten.WriteXml(gut)
+                  IO.File.WriteAllText(kaputt, "<NewDataSet><Tastenbelegung><Taste>1</Taste>")
+                  Ausfuehren("UPDATE Tastenbelegung SET Artikel = 'Wasser' WHERE Taste = 1;")
+                  DateiWaehlen("Tastenbelegung laden", gut)
+                  k.TLaden.PerformClick()
+                  Assert.Equal("Cola", Abfrage("SELECT Artikel FROM Tastenbelegung WHERE Taste = 1").Rows(0)(0))
+                  DateiWaehlen("Tastenbelegung laden", kaputt)
+                  k.TLaden.PerformClick()
+                  Assert.Equal(76, Abfrage("SELECT * FROM Tastenbelegung").Rows.Count)
+                  Assert.Equal(76, k.dsTasten.Tables(0).Rows.Count)
+                  Assert.StartsWith("Cola", k.Button1.Text)
+              End Sub)
+    End Sub
+
     <Fact>
     Sub Schliessen_nur_ohne_offenen_Bon()
         AufUi(Sub()

@@ -64,6 +64,9 @@ Public Class ZvtPayTests
         Assert.Equal(0, ExitCode(Start("12,50")))
         Assert.Contains("Zahlung 12,50 Beleg 1", Log())
         Assert.Equal("1", XDocument.Load(_userConfig)...<setting>.Single(Function(s) s.@name = "LastReceiptNumber").<value>.Value)
+        ' A dot as the decimal separator is no group separator.
+        Assert.Equal(0, ExitCode(Start("7.50")))
+        Assert.Contains("Zahlung 7,50 Beleg 2", Log())
     End Sub
 
     <Fact>
@@ -122,12 +125,17 @@ Public Class ZvtPayTests
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", _home)
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", _home)
         Dim s = Global.ZvtPay.My.MySettings.Default
+        ' Set outside the dialog, which has no field for it.
+        s.BonAmTerminal = True
+        s.Save()
         Dim eingaben = {({"", "4711", "1"}), ({"127.0.0.1", "abc", "1"}), ({"127.0.0.1", "4711", "1000000"}), ({"127.0.0.1", "4711", "123456"})}
-        Dim geklickt = 0, vorherGespeichert = False
+        Dim geklickt = 0, vorherGespeichert = False, amTerminalGelassen = True
         ' Shown modally as the program shows it; each entry is typed and saved from the dialog's own loop.
         Using f As New EinstellungenForm(), t As New Windows.Forms.Timer With {.Interval = 500, .Enabled = True}
             AddHandler t.Tick, Sub()
                                    t.Stop()
+                                   ' What the dialog holds in memory is what its Save writes.
+                                   amTerminalGelassen = amTerminalGelassen And s.BonAmTerminal
                                    s.Reload()
                                    vorherGespeichert = vorherGespeichert Or s.Port = 4711
                                    f.txtIp.Text = eingaben(geklickt)(0)
@@ -151,6 +159,7 @@ Public Class ZvtPayTests
         Assert.False(vorherGespeichert)
         s.Reload()
         Assert.Equal({"127.0.0.1", "4711", "123456"}, {s.IP, s.Port.ToString(), s.ZvtPassword.ToString()})
+        Assert.True(amTerminalGelassen)
     End Sub
 
     Private Function Start(args As String) As Process
