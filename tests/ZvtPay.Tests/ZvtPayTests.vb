@@ -125,9 +125,6 @@ Public Class ZvtPayTests
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", _home)
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", _home)
         Dim s = Global.ZvtPay.My.MySettings.Default
-        ' Set outside the dialog, which has no field for it.
-        s.BonAmTerminal = True
-        s.Save()
         Dim eingaben = {({"", "4711", "1"}), ({"127.0.0.1", "abc", "1"}), ({"127.0.0.1", "4711", "1000000"}), ({"127.0.0.1", "4711", "123456"})}
         Dim geklickt = 0, vorherGespeichert = False, amTerminalGelassen = True
         ' Shown modally as the program shows it; each entry is typed and saved from the dialog's own loop.
