@@ -41,7 +41,7 @@ Partial Public Class Kasse
     End Sub
 
     ''' <summary>
-    ''' Switches storno mode off, or asks for its password: Enter accepts "12" (EnterButton_Click).
+    ''' Switches storno mode off, or asks for its password: Enter accepts My.Settings.Stornopasswort (EnterButton_Click).
     ''' </summary>
     Private Sub BtStorno_Click(sender As Object, e As EventArgs) Handles BtStorno.Click, btStorno2.Click
         If StornoAktiv = True Then
