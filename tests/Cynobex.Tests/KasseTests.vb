@@ -112,6 +112,17 @@ Public Class KasseTests
     End Sub
 
     <Fact>
+    Sub Vorgaben_der_Einstellungen_bleiben_nach_dem_Speichern()
+        AufUi(Sub()
+                  NeueKasse()
+                  Cynobex.My.MySettings.Default.Save()
+                  Cynobex.My.MySettings.Default.Reload()
+                  Assert.Equal("1905", Cynobex.My.MySettings.Default.Startwort)
+                  Assert.Equal("12", Cynobex.My.MySettings.Default.Stornopasswort)
+              End Sub)
+    End Sub
+
+    <Fact>
     Sub Verschluesseln_und_Entschluesseln_geben_den_Text_zurueck()
         Dim geheim = Testzeit.Verschlüsseln("4711", "21")
         Assert.NotEqual("4711", geheim)
