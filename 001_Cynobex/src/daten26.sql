@@ -3,12 +3,12 @@
 -- Column types give the .NET types the code expects: INTEGER Int64, INT Int32, TEXT String, DOUBLE Double,
 -- BIT Boolean. Amounts are DOUBLE. Column order counts where the code reads by position (Item(n)).
 
--- Registration: Item(1) status, Item(2) e-mail, Item(4) database version (Kasse.2.vb), one row with ID 1.
+-- Registration: Item(1) status, Item(2) e-mail, Item(4) database version (Kasse.Laden.vb), one row with ID 1.
 CREATE TABLE Registrierung (ID INTEGER PRIMARY KEY, Status INT, Emailadresse TEXT, Code TEXT, Datenbankversion INT);
 INSERT INTO Registrierung VALUES (1, 0, '', '', 2026);
 
 -- Product keys 1-76, read by position: 1 label, 2 price, 3 HTML colour, 4 enabled, 5 VAT %, 6 not printed,
--- 9 deposit, 10 printer (Module1, Kasse.5.vb). Price, VAT rate and deposit are text as the key editor shows
+-- 9 deposit, 10 printer (Module1, Kasse.Tasteneingabe.vb). Price, VAT rate and deposit are text as the key editor shows
 -- them ("2,50", "19,00"): it finds the key's VAT rate in its list by that text.
 CREATE TABLE Tastenbelegung (Taste INT PRIMARY KEY, Artikel TEXT, Preis TEXT, Farbe TEXT, Aktiv BIT, MwSt TEXT,
     BonNichtDrucken BIT, UStID INT, Artikelart INT, Pfand TEXT, DruckerId INT);
