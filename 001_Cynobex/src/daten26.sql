@@ -29,7 +29,7 @@ INSERT INTO USt (UStID, Prozent, Bezeichnung) VALUES (1, 19, 'Regelsteuersatz'),
     (5, 0, 'Nicht steuerbar');
 
 -- Waiter keys, read by position: 1 key code, 2 waiter number, 3 colour, 4 name. Rows 1-22 are waiters,
--- row 23 the main till (number 100). "xxx" is the code of a key not given out (Einstellung.2.vb).
+-- row 23 the main till (number 100). "xxx" is the code of a key not given out (Einstellung.Stammdaten.vb).
 CREATE TABLE Schluessel (ID INTEGER PRIMARY KEY, Code TEXT, Nr INT, Farbe TEXT, BedName TEXT);
 WITH RECURSIVE n(ID) AS (SELECT 1 UNION ALL SELECT ID + 1 FROM n WHERE ID < 23)
 INSERT INTO Schluessel SELECT ID, 'xxx', CASE WHEN ID = 23 THEN 100 ELSE ID END, '', '' FROM n;

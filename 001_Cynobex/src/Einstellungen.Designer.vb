@@ -1,4 +1,0 @@
-Partial Class Einstellung
-    Inherits System.Windows.Forms.Form
-
-End Class
