@@ -69,7 +69,7 @@ Partial Public Class Einstellung
 
         Dim strDrucker As String, ArrdgvString As New ArrayList
         For Each DruckerName In PrinterSettings.InstalledPrinters
-            strDrucker = CStr(DruckerName)
+            strDrucker = DruckerName
             ArrdgvString.Add(strDrucker)
         Next
 

@@ -35,7 +35,7 @@ Partial Public Class Kasse
 
 
     Private ReadOnly DataConString$ = "Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" &
-                        CStr(My.Computer.FileSystem.SpecialDirectories.MyDocuments) &
+                        My.Computer.FileSystem.SpecialDirectories.MyDocuments &
                         "\Cynobex2\daten26.mdb; Jet OLEDB:Database Password=DB_PASSWORD;"
     Friend con As New OleDbConnection(DataConString)
 
