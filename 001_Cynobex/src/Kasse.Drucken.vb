@@ -19,7 +19,7 @@ Partial Public Class Kasse
         Dim Bon_TK As EscPosPrinter = New EscPosPrinter() 'Bon Theke
         Dim Bon_KG As EscPosPrinter = New EscPosPrinter() 'Bon Kueche
         Dim Bon_SO As EscPosPrinter = New EscPosPrinter() 'Bon SonstigeBonDrucker
-        Dim Rechnungsfuss As DataTable, BonTime As String  ' Rechnungsfuss
+        Dim Rechnungsfuss As DataTable, Zwischenraum As String  ' Rechnungsfuss
         Dim Dr_Zeile As DataRow        'Printpuffer
         Dim TableRx As DataTable = dsBon.Tables("Bon") 'Rechnungstable
         Dim Zeile As Integer
@@ -42,7 +42,7 @@ Partial Public Class Kasse
         Finally
             con.Close()
         End Try
-        Dim Rechnungstable As DataRow
+        Dim Rechnungszeile As DataRow
         ' Fill without a table name creates the table "Table", which every query in this method
         ' reads back.
         Rechnungsfuss = AuswertAdp.Tables("Table")
@@ -242,13 +242,13 @@ Partial Public Class Kasse
 
                     ' Each row here comes from the query grouped only by Artikel, so the quantity
                     ' and price are sums across all rows for that article.
-                    For Each Rechnungstable In Rechnungsfuss.Rows
-                        ' BonTime is reused to hold the spacer that goes between the article and
+                    For Each Rechnungszeile In Rechnungsfuss.Rows
+                        ' Zwischenraum holds the spacer that goes between the article and
                         ' the price. Its length comes from Leerzeichen applied to the
                         ' article-and-price text.
-                        BonTime = Leerzeichen(Rechnungstable("Artikel") & Format(Rechnungstable("Preis"), "##0.00") & " " & My.Settings.Währung)
-                        Bon_TK.WriteLine(Rechnungstable("Anzahl") & " x " & Rechnungstable("Artikel") & BonTime & Format(Rechnungstable("Preis"), "##0.00") & " " & My.Settings.Währung)
-                        If My.Settings.Dr1Einzelbon = False Then Protokoll_Txt("ID " & BonID & " " & Rechnungstable("Anzahl") & "x " & Rechnungstable("Artikel") & " " & Format(Rechnungstable("Preis"), "##0.00") & My.Settings.Währung)
+                        Zwischenraum = Leerzeichen(Rechnungszeile("Artikel") & Format(Rechnungszeile("Preis"), "##0.00") & " " & My.Settings.Währung)
+                        Bon_TK.WriteLine(Rechnungszeile("Anzahl") & " x " & Rechnungszeile("Artikel") & Zwischenraum & Format(Rechnungszeile("Preis"), "##0.00") & " " & My.Settings.Währung)
+                        If My.Settings.Dr1Einzelbon = False Then Protokoll_Txt("ID " & BonID & " " & Rechnungszeile("Anzahl") & "x " & Rechnungszeile("Artikel") & " " & Format(Rechnungszeile("Preis"), "##0.00") & My.Settings.Währung)
                     Next
                     If Testbetrieb = 1 Then Protokoll_Txt("Testbetrieb:")
                     Bon_TK.WriteLine("------------------------------------------")
@@ -426,13 +426,13 @@ Partial Public Class Kasse
                     ' only. After the method ends, it holds the last station total computed, not
                     ' the sale total.
                     GDSumme = 0
-                    For Each Rechnungstable In Rechnungsfuss.Rows
+                    For Each Rechnungszeile In Rechnungsfuss.Rows
 
-                        BonTime = Leerzeichen(Rechnungstable("Artikel") & Format(Rechnungstable("Preis"), "##0.00") & " " & My.Settings.Währung)
-                        Bon_KG.WriteLine(Rechnungstable("Anzahl") & " x " & Rechnungstable("Artikel"))
+                        Zwischenraum = Leerzeichen(Rechnungszeile("Artikel") & Format(Rechnungszeile("Preis"), "##0.00") & " " & My.Settings.Währung)
+                        Bon_KG.WriteLine(Rechnungszeile("Anzahl") & " x " & Rechnungszeile("Artikel"))
                         ' CSng converts each summed price to Single before adding, so the total is
                         ' a floating-point value and not an exact decimal.
-                        GDSumme += CSng(Rechnungstable("Preis"))
+                        GDSumme += CSng(Rechnungszeile("Preis"))
                     Next
                     If Testbetrieb = 1 Then Protokoll_Txt("Testbetrieb:")
                     Bon_KG.WriteLine("------------------------------------------")
@@ -595,11 +595,11 @@ Partial Public Class Kasse
                     ' Overwrites GDSumme again. If this branch runs, the method leaves printer 3's
                     ' total in it.
                     GDSumme = 0
-                    For Each Rechnungstable In Rechnungsfuss.Rows
+                    For Each Rechnungszeile In Rechnungsfuss.Rows
 
-                        Bon_SO.WriteLine(Rechnungstable("Anzahl") & " x " & Rechnungstable("Artikel"))
+                        Bon_SO.WriteLine(Rechnungszeile("Anzahl") & " x " & Rechnungszeile("Artikel"))
 
-                        GDSumme += CSng(Rechnungstable("Preis"))
+                        GDSumme += CSng(Rechnungszeile("Preis"))
                     Next
 
                     ' Ausgabe Drucker 3
