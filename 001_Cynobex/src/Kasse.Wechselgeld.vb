@@ -9,12 +9,10 @@ Partial Public Class Kasse
         Dim SQL As String
         Dim WGAdapter As OleDbDataAdapter
         Dim value As Single
-        Dim SUM As String
         'Wechselgeldtabelle auslesen
         WG_Table = New DataSet
 
-        SUM = "Select sum(Preis) as Preis, GV_Typ from Gesamt where (Test_Bit = 0) and (GV_Typ = 'Anfangsbestand') group by GV_Typ"
-        SQL = SUM
+        SQL = "Select sum(Preis) as Preis, GV_Typ from Gesamt where (Test_Bit = 0) and (GV_Typ = 'Anfangsbestand') group by GV_Typ"
         WGAdapter = New OleDbDataAdapter(SQL, con)
 
         ' con must be closed on entry, otherwise Open throws.
