@@ -159,6 +159,21 @@ Public Class ZvtPayTests
         Assert.True(amTerminalGelassen)
     End Sub
 
+    <Fact>
+    Public Sub Vorgabe_der_Adresse_bleibt_nach_dem_Speichern_einer_Zahlung()
+        ' No user.config yet: the settings hold their defaults, and nothing connects to them here.
+        File.Delete(_userConfig)
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", _home)
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", _home)
+        Dim s = Global.ZvtPay.My.MySettings.Default
+        s.Reload()
+        ' What a paid payment stores.
+        s.LastReceiptNumber = 1
+        s.Save()
+        s.Reload()
+        Assert.Equal("192.168.1.48", s.IP)
+    End Sub
+
     Private Function Start(args As String) As Process
         Dim psi As New ProcessStartInfo(Path.Combine(Dir, "ZvtPay.exe"), args) With {.UseShellExecute = False}
         psi.EnvironmentVariables("XDG_DATA_HOME") = _home
