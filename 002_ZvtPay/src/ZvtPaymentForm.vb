@@ -253,18 +253,18 @@ Friend Class ZvtPaymentForm
         ' Cleared so that a receipt number from an earlier attempt is not saved for this one.
         _capturedReceiptNumber = 0
 
-        Dim laden = My.MySettings.Default
+        Dim settings = My.MySettings.Default
 
         ' Without an IP no connection is attempted, and the exit code is 4.
-        If String.IsNullOrWhiteSpace(laden.IP) Then
+        If String.IsNullOrWhiteSpace(settings.IP) Then
             _exitCode = 4
             lblStatus.Text = "IP-Adresse fehlt (My.Settings.IP)."
             Return
         End If
 
-        lblStatus.Text = "Verbindung zu " & laden.IP & ":" & laden.Port.ToString() & " ..."
+        lblStatus.Text = "Verbindung zu " & settings.IP & ":" & settings.Port.ToString() & " ..."
 
-        Using zvtConnection As New TcpNetworkDeviceCommunication(laden.IP, laden.Port, False, Nothing)
+        Using zvtConnection As New TcpNetworkDeviceCommunication(settings.IP, settings.Port, False, Nothing)
             Try
                 Await zvtConnection.ConnectAsync()
                 ' ConnectAsync can complete without a connection, so IsConnected is checked.
@@ -276,7 +276,7 @@ Friend Class ZvtPaymentForm
                 End If
 
                 Dim cfg As New ZvtClientConfig With {
-                    .Password = laden.ZvtPassword,
+                    .Password = settings.ZvtPassword,
                     .Language = Language.German,
                     .Encoding = ZvtEncoding.CodePage437
                 }
@@ -292,7 +292,7 @@ Friend Class ZvtPaymentForm
                     lblStatus.Text = "Registrierung am Terminal ..."
                     ' The payment or reversal is sent only after registration succeeds. A failed
                     ' registration maps to the same exit codes.
-                    Dim registrationResponse = Await zvt.RegistrationAsync(CreateRegistrationConfig(laden.BonAmTerminal))
+                    Dim registrationResponse = Await zvt.RegistrationAsync(CreateRegistrationConfig(settings.BonAmTerminal))
 
                     If registrationResponse.State <> CommandResponseState.Successful Then
                         _exitCode = MapCommandResponseToExitCode(registrationResponse)
@@ -312,8 +312,8 @@ Friend Class ZvtPaymentForm
                         ' the operation runs. A success without such a status saves nothing, and
                         ' the previously stored number stays.
                         If saveReceiptOnSuccess AndAlso _capturedReceiptNumber > 0 Then
-                            laden.LastReceiptNumber = _capturedReceiptNumber
-                            laden.Save()
+                            settings.LastReceiptNumber = _capturedReceiptNumber
+                            settings.Save()
                             lblResponse.Text = lblResponse.Text & vbCrLf & "Beleg-Nr. gespeichert: " & _capturedReceiptNumber.ToString()
                         End If
 
