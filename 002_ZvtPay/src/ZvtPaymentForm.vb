@@ -190,8 +190,7 @@ Friend Class ZvtPaymentForm
 #Region "Lifecycle"
 
     Private Async Sub ZvtPaymentForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim cmdArgsList = Environment.GetCommandLineArgs()
-        If Not TryParseCommandLine(cmdArgsList) Then
+        If Not TryParseCommandLine(Environment.GetCommandLineArgs()) Then
             _exitCode = 9
             Close()
             Return
